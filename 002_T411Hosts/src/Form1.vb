@@ -101,7 +101,7 @@ Public Class Form1
         RichTextBox1.Text = Nothing
         insertline = Nothing
 
-        My.Computer.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts", systeme32 & "\drivers\etc\hosts_oldt411", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts", systeme32 & "\drivers\etc\hosts_oldt411", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
         insertline = insertline & "Réussie: création du fichier " & systeme32 & "\drivers\etc\hosts_oldt411" & vbCrLf
         RichTextBox1.Text = insertline
         Using objWriter As IO.StreamWriter = System.IO.File.AppendText(systeme32 & "\drivers\etc\hosts")
@@ -145,7 +145,7 @@ Public Class Form1
         insertline = Nothing
         My.Computer.FileSystem.DeleteFile(systeme32 & "\drivers\etc\hosts")
         insertline = "Réussie: suppression de " & systeme32 & "\drivers\etc\hosts" & vbCrLf
-        My.Computer.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts_oldt411", systeme32 & "\drivers\etc\hosts", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts_oldt411", systeme32 & "\drivers\etc\hosts", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
         My.Computer.FileSystem.DeleteFile(systeme32 & "\drivers\etc\hosts_oldt411")
         insertline = insertline & "Réussie: " & systeme32 & "\drivers\etc\hosts_oldt411 renommé en " & Chr(34) & "hosts" & Chr(34) & vbCrLf
         insertline = insertline & "Réussie: suppression de " & systeme32 & "\drivers\etc\hosts_oldt411" & vbCrLf
