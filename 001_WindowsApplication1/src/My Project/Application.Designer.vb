@@ -1,0 +1,11 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
+        Protected Overrides Sub OnCreateMainForm()
+            Gecko.Xpcom.Initialize("Firefox")
+            Me.MainForm = Global.WindowsApplication1.Form1
+        End Sub
+    End Class
+End Namespace

@@ -1,0 +1,28 @@
+Namespace My.Resources
+
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    resourceMan = New Global.System.Resources.ResourceManager("WindowsApplication1.Resources", GetType(Resources).Assembly)
+                End If
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property Image1() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Image1"), System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Image2() As System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Image2"), System.Drawing.Bitmap)
+            End Get
+        End Property
+    End Module
+End Namespace
