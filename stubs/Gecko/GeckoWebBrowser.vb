@@ -129,7 +129,7 @@ Public Class LauncherDialogEvent
     Public ReadOnly Property Mime As Object
     Private cancelled As Boolean
 
-    Friend Sub New(filename As String, url As String)
+    Public Sub New(filename As String, url As String)
         Me.Filename = filename
         Me.Url = url
     End Sub

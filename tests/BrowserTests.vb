@@ -1,0 +1,112 @@
+Imports Gecko
+Imports WindowsApplication1
+
+Public Class BrowserTests
+    ' The browser as the program's start makes it, shown and waited for the domain and home page.
+    ' The Download handlers of earlier tests' forms are dropped, as each program has one Form1.
+    Private Function OpenBrowser() As Form1
+        GetType(LauncherDialog).GetField("DownloadEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        Dim form = CType(MainFormOf(New WindowsApplication1.My.MyApplication()), Form1)
+        form.Show()
+        Assert.True(WaitFor(Function() form.TextBox2.Text <> "" AndAlso form.GeckoWebBrowser1.Url.IsFile))
+        Return form
+    End Function
+
+    Private Sub Go(form As Form1, address As String)
+        form.GeckoWebBrowser1.Navigate(address)
+        Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri = address))
+    End Sub
+
+    <Fact>
+    Sub StartOpensHomeForTheDownloadedDomain()
+        Using form = OpenBrowser()
+            Assert.Equal("Connecté sur t411.test.", form.TextBox2.Text)
+            Assert.Equal(Color.Green, form.TextBox2.ForeColor)
+            Assert.True(form.GeckoWebBrowser1.Enabled)
+            Assert.EndsWith("/home.html#domain=t411.test", form.GeckoWebBrowser1.Url.AbsoluteUri)
+            Assert.Equal("/t411", form.TextBox1.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub SiteOnThisMachineIsRejectedAndShowsTheUnblockForm()
+        Using answering = AnswerDialogs(Sub(box) box.Close()), form = OpenBrowser()
+            SetField(form, "domainesite411", "www.meltalor.example")
+            form.testip()
+            Assert.Equal("Connexion rejectée avec www.meltalor.example.", form.TextBox2.Text)
+            Assert.Equal(Color.Red, form.TextBox2.ForeColor)
+            Dim unblock = Application.OpenForms.OfType(Of Form2)().Single()
+            Assert.True(WaitFor(Function() Field(unblock, "bloct411") IsNot Nothing AndAlso unblock.TextBox1.Text <> ""))
+            unblock.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Sub AddressBarAndNavigationRules()
+        Dim visited As New List(Of String)
+        Using form = OpenBrowser()
+            AddHandler form.GeckoWebBrowser1.Navigated, Sub() visited.Add(form.GeckoWebBrowser1.Url.AbsoluteUri)
+            form.Button3.Enabled = True
+            form.TextBox1.Text = "/t411/forum/"
+            CallPrivate(form, "TextBox1_KeyDown", form.TextBox1, New KeyEventArgs(Keys.Enter))
+            Assert.False(form.Button3.Enabled)
+            Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri = "https://www.t411.test/forum/"))
+            Assert.Equal("/t411/forum/", form.TextBox1.Text)
+            Assert.True(form.Button1.Enabled)
+
+            form.GeckoWebBrowser1.Navigate("http://www.t411.test/top/")
+            Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri = "https://www.t411.test/top/"))
+
+            form.GeckoWebBrowser1.Navigate("https://elsewhere.test/")
+            Assert.True(WaitFor(Function() visited.Last() = "https://www.t411.test/top/" AndAlso visited.Contains("https://elsewhere.test/")))
+            Assert.Equal("/t411/top/", form.TextBox1.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub BackThenForward()
+        Using form = OpenBrowser()
+            Dim home = form.GeckoWebBrowser1.Url.AbsoluteUri
+            Go(form, "https://www.t411.test/a/")
+            form.Button1.PerformClick()
+            Assert.True(form.Button3.Enabled)
+            Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri = home))
+            form.Button3.PerformClick()
+            Assert.False(form.Button3.Enabled)
+            Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri = "https://www.t411.test/a/"))
+        End Using
+    End Sub
+
+    <Fact>
+    Sub FileLinkIsSavedWhereTheDialogSays()
+        Dim target = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName() & ".txt")
+        Dim filters As New List(Of String)
+        Using form = OpenBrowser(), answering = AnswerDialogs(Sub(dialog)
+                                                      Dim save = CType(Field(dialog, "owner"), SaveFileDialog)
+                                                      filters.Add(save.Filter)
+                                                      CType(Field(save, "fileNameComboBox"), ComboBox).Text = target
+                                                      CType(Field(save, "openSaveButton"), Button).PerformClick()
+                                                  End Sub)
+            form.GeckoWebBrowser1.Navigate("https://www.domains.example/t411/t411-Hosts.txt")
+            Assert.True(WaitFor(Function() IO.File.Exists(target)))
+            Assert.Contains("www.t411.test", IO.File.ReadAllText(target))
+            Assert.Equal({"TXT File (*.txt)|*.txt"}, filters)
+            Assert.True(form.GeckoWebBrowser1.Url.IsFile)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub SaveDialogFilterFollowsTheLastDotAndCancelSavesNothing()
+        Dim filters As New List(Of String)
+        Using form = OpenBrowser(), answering = AnswerDialogs(Sub(dialog)
+                                                      filters.Add(CType(Field(dialog, "owner"), SaveFileDialog).Filter)
+                                                      dialog.Close()
+                                                  End Sub)
+            For Each name In {"a.b.torrent", "README"}
+                CallPrivate(form, "LauncherDialog_Download", Nothing, New LauncherDialogEvent(name, "https://www.domains.example/t411/" & name))
+            Next
+            Assert.Equal({"TORRENT File (*.torrent)|*.torrent", "File (*.*)|*.*"}, filters)
+            Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "a.b.torrent")))
+        End Using
+    End Sub
+End Class
