@@ -109,4 +109,50 @@ Public Class BrowserTests
             Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "a.b.torrent")))
         End Using
     End Sub
+
+    <Fact>
+    Sub MenusOpenHomeAboutAndClose()
+        Using form = OpenBrowser()
+            Go(form, "https://www.t411.test/a/")
+            form.MenuItem6.PerformClick()
+            Assert.True(WaitFor(Function() form.GeckoWebBrowser1.Url.AbsoluteUri.EndsWith("/home.html#domain=t411.test")))
+            form.MenuItem7.PerformClick()
+            Assert.Equal("À propos", Application.OpenForms.OfType(Of Form3)().Single().Text)
+            Application.OpenForms.OfType(Of Form3)().Single().Close()
+            form.MenuItem2.PerformClick()
+            Assert.True(form.IsDisposed)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub UnblockMenuStartsTheTool()
+        Using form = OpenBrowser()
+            Dim before = Process.GetProcesses().Select(Function(p) p.Id).ToList()
+            form.MenuItem5.PerformClick()
+            Dim expected = "T411 Unblock.exe" & vbNullChar & Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & vbNullChar
+            Dim started As Process = Nothing
+            Assert.True(WaitFor(Function()
+                                    started = Process.GetProcesses().FirstOrDefault(Function(p) Not before.Contains(p.Id) AndAlso IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").EndsWith(expected))
+                                    Return started IsNot Nothing
+                                End Function))
+            started.Kill()
+        End Using
+    End Sub
+
+    <Fact>
+    Sub PageClickWindowRequestAndResize()
+        Using form = OpenBrowser()
+            form.Button3.Enabled = True
+            CallPrivate(form.GeckoWebBrowser1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+            Assert.False(form.Button3.Enabled)
+
+            Dim request As New GeckoCreateWindow2EventArgs()
+            CallPrivate(form, "GeckoWebBrowser1_CreateWindow2", form.GeckoWebBrowser1, request)
+            Assert.True(request.Cancel)
+
+            form.WindowState = FormWindowState.Normal
+            form.Width = 700
+            Assert.Equal(682, form.GeckoWebBrowser1.Width)
+        End Using
+    End Sub
 End Class

@@ -84,4 +84,14 @@ Public Class UnblockTests
             Assert.All(messages, Sub(message) Assert.StartsWith("Le fichier hosts n'existe pas dans " & folder, message))
         End Using
     End Sub
+
+    <Fact>
+    Sub ButtonsOpenTheHostsFileAndFolderAndMenuCloses()
+        Using form = OpenForm("")
+            form.Button2.PerformClick()
+            form.Button3.PerformClick()
+            form.MenuItem1.PerformClick()
+            Assert.True(form.IsDisposed)
+        End Using
+    End Sub
 End Class

@@ -22,7 +22,7 @@ Partial Class Form3
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "Form3"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "À propos"
         Me.ResumeLayout(False)
         Me.PerformLayout()
