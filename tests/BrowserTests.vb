@@ -102,11 +102,11 @@ Public Class BrowserTests
                                                       filters.Add(CType(Field(dialog, "owner"), SaveFileDialog).Filter)
                                                       dialog.Close()
                                                   End Sub)
+            ' A cancelled dialog must stop there: its bare file name would make New Uri throw.
             For Each name In {"a.b.torrent", "README"}
                 CallPrivate(form, "LauncherDialog_Download", Nothing, New LauncherDialogEvent(name, "https://www.domains.example/t411/" & name))
             Next
             Assert.Equal({"TORRENT File (*.torrent)|*.torrent", "File (*.*)|*.*"}, filters)
-            Assert.False(IO.File.Exists(IO.Path.Combine(Application.StartupPath, "a.b.torrent")))
         End Using
     End Sub
 

@@ -37,7 +37,7 @@ Public Class GeckoWebBrowser
             Post(Sub()
                      If Url.AbsoluteUri <> "about:blank" Then back.Push(Url)
                      forward.Clear()
-                     Show(target)
+                     ShowPage(target)
                  End Sub)
         End If
     End Sub
@@ -46,7 +46,7 @@ Public Class GeckoWebBrowser
         Post(Sub()
                  If back.Count = 0 Then Return
                  forward.Push(Url)
-                 Show(back.Pop())
+                 ShowPage(back.Pop())
              End Sub)
     End Sub
 
@@ -63,7 +63,7 @@ Public Class GeckoWebBrowser
                                       End Sub))
     End Sub
 
-    Private Overloads Sub Show(target As Uri)
+    Private Sub ShowPage(target As Uri)
         Url = target
         RaiseEvent Navigated(Me, New GeckoNavigatedEventArgs())
         RaiseEvent DocumentCompleted(Me, New Events.GeckoDocumentCompletedEventArgs())
