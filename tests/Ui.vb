@@ -16,10 +16,12 @@ Module Ui
 
     Private Function Member(target As Object, name As String) As MemberInfo
         Dim type = target.GetType()
-        Do Until type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).Any()
+        Dim found = type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
+        Do Until found.Any()
             type = type.BaseType
+            found = type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)
         Loop
-        Return type.GetMember(name, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance)(0)
+        Return found(0)
     End Function
 
     Function Field(target As Object, name As String) As Object
