@@ -43,16 +43,17 @@ Module Ui
         Return CType(Field(app, "MainForm"), Form)
     End Function
 
-    ' Each modal window (message box, save dialog) is handed to answer as soon as it opens, until
-    ' the returned timer is disposed.
+    ' Each modal window (message box, save dialog) is handed to answer once, the topmost first, as
+    ' one opened over another must close first; until the returned timer is disposed.
     Function AnswerDialogs(answer As Action(Of Form)) As Timer
         Dim answered As New List(Of Form)
         Dim timer As New Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not answered.Contains(f)).ToList()
+                                   Dim dialog = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
+                                   If dialog IsNot Nothing AndAlso Not answered.Contains(dialog) Then
                                        answered.Add(dialog)
                                        answer(dialog)
-                                   Next
+                                   End If
                                End Sub
         timer.Start()
         Return timer

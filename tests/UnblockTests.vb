@@ -21,7 +21,8 @@ Public Class UnblockTests
 
     <Fact>
     Sub StartDownloadsTheListAndTheDomain()
-        Using form = OpenForm("127.0.0.1 localhost" & vbCrLf)
+        ' Both files come over https: the stub serves no plain http, so a failed download fails here.
+        Using answering = AnswerDialogs(Sub(box) box.Close()), form = OpenForm("127.0.0.1 localhost" & vbCrLf)
             Assert.Contains("www.t411.test", CStr(Field(form, "bloct411")))
             Assert.Equal("t411.test", Field(form, "domainesite411"))
             Assert.True(form.Button1.Enabled)

@@ -184,7 +184,7 @@ Public Class Form1
             End Try
 
         Else
-            MsgBox("Impossible de récupérer le fichier http://www.meltalor.example/t411/t411-domaine.txt")
+            MsgBox("Impossible de récupérer le fichier https://www.meltalor.example/t411/t411-domaine.txt")
         End If
 
     End Sub
@@ -212,7 +212,7 @@ Public Class Form1
 
 
         Else
-            MsgBox("Impossible de récupérer le fichier http://www.meltalor.example/t411/t411-Hosts.txt")
+            MsgBox("Impossible de récupérer le fichier https://www.meltalor.example/t411/t411-Hosts.txt")
         End If
     End Sub
     Private Sub client_ProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
@@ -224,12 +224,12 @@ Public Class Form1
         httpclient = New System.Net.WebClient
         AddHandler httpclient.DownloadProgressChanged, AddressOf client_ProgressChanged
         AddHandler httpclient.DownloadFileCompleted, AddressOf client_DownloadCompleted
-        httpclient.DownloadFileAsync(New System.Uri("http://www.meltalor.example/t411/t411-Hosts.txt"), My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-hosts.txt")
+        httpclient.DownloadFileAsync(New System.Uri("https://www.meltalor.example/t411/t411-Hosts.txt"), My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-hosts.txt")
 
         httpclient = New System.Net.WebClient
         AddHandler httpclient.DownloadProgressChanged, AddressOf client_ProgressChanged
         AddHandler httpclient.DownloadFileCompleted, AddressOf domaine_DownloadCompleted
-        httpclient.DownloadFileAsync(New System.Uri("http://www.meltalor.example/t411/t411-Domaine.txt"), My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-domaine.txt")
+        httpclient.DownloadFileAsync(New System.Uri("https://www.meltalor.example/t411/t411-Domaine.txt"), My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-domaine.txt")
 
     End Sub
     Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
