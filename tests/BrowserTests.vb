@@ -126,10 +126,13 @@ Public Class BrowserTests
 
     <Fact>
     Sub UnblockMenuStartsTheTool()
+        ' A folder name with a space must reach the tool as one argument.
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "local data"))
         Using form = OpenBrowser()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Nothing)
             Dim before = Process.GetProcesses().Select(Function(p) p.Id).ToList()
             form.MenuItem5.PerformClick()
-            Dim expected = "T411 Unblock.exe" & vbNullChar & Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & vbNullChar
+            Dim expected = "T411 Unblock.exe" & vbNullChar & IO.Path.Combine(IO.Path.GetTempPath(), "local data") & vbNullChar
             Dim started As Process = Nothing
             Assert.True(WaitFor(Function()
                                     started = Process.GetProcesses().FirstOrDefault(Function(p) Not before.Contains(p.Id) AndAlso IO.File.Exists("/proc/" & p.Id & "/cmdline") AndAlso IO.File.ReadAllText("/proc/" & p.Id & "/cmdline").EndsWith(expected))

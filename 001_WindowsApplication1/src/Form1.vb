@@ -335,7 +335,7 @@ Public Class Form1
 
     Private Sub MenuItem5_Click_1(sender As System.Object, e As System.EventArgs) Handles MenuItem5.Click
         ' The external program gets the local application data folder as its argument.
-        Diagnostics.Process.Start("T411 Unblock.exe", app)
+        Diagnostics.Process.Start("T411 Unblock.exe", Chr(34) & app & Chr(34))
     End Sub
 
     Private Sub GeckoWebBrowser1_CanGoForwardChanged(sender As Object, e As System.EventArgs) Handles GeckoWebBrowser1.CanGoForwardChanged
