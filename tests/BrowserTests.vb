@@ -156,6 +156,8 @@ Public Class BrowserTests
             form.WindowState = FormWindowState.Normal
             form.Width = 700
             Assert.Equal(682, form.GeckoWebBrowser1.Width)
+            form.Height = 500
+            Assert.Equal(425, form.Label1.Top)
         End Using
     End Sub
 End Class

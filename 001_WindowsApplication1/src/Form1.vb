@@ -148,6 +148,7 @@ Public Class Form1
     Private Sub Form1_Resize(sender As System.Object, e As System.EventArgs) Handles Me.Resize
         GeckoWebBrowser1.Width = Me.Width - 18
         GeckoWebBrowser1.Height = Me.Height - 120
+        Label1.Top = Me.Height - 75
     End Sub
 
     ' Gecko naviguer avec geckobrowser1 quand on commence a naviguer ....
