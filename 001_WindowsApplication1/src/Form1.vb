@@ -224,9 +224,9 @@ Public Class Form1
     End Sub
 
     Private Sub domaine_DownloadCompleted(sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
-        ' dl is set only by progress events. If none came, the download is taken as failed and the
-        ' domain stays at its default.
-        If dl Then
+        ' dl is set only by progress events. If none came, or the download ended in an error, it is
+        ' taken as failed and the domain stays at its default.
+        If dl AndAlso e.Error Is Nothing Then
 
             Try
                 If (System.IO.File.Exists(My.Computer.FileSystem.SpecialDirectories.Temp + "\t411-domaine.txt")) Then

@@ -101,7 +101,7 @@ Public Class Form1
         RichTextBox1.Text = Nothing
         insertline = Nothing
 
-        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts", systeme32 & "\drivers\etc\hosts_oldt411", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts", systeme32 & "\drivers\etc\hosts_oldt411", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
         insertline = insertline & "Réussie: création du fichier " & systeme32 & "\drivers\etc\hosts_oldt411" & vbCrLf
         RichTextBox1.Text = insertline
         Using objWriter As IO.StreamWriter = System.IO.File.AppendText(systeme32 & "\drivers\etc\hosts")
@@ -115,6 +115,7 @@ Public Class Form1
                 objReader.Close()
             Catch ex As Exception
                 MsgBox("Impossible de récupérer le fichier" & My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-hosts.txt")
+                Exit Sub
             End Try
             insertline = RichTextBox1.Text & "Ajout des lignes suivantes dans le fichier " & Chr(34) & "hosts" & Chr(34) & " :" & vbCrLf
             insertline = insertline & bloct411 & vbCrLf
@@ -145,7 +146,7 @@ Public Class Form1
         insertline = Nothing
         My.Computer.FileSystem.DeleteFile(systeme32 & "\drivers\etc\hosts")
         insertline = "Réussie: suppression de " & systeme32 & "\drivers\etc\hosts" & vbCrLf
-        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts_oldt411", systeme32 & "\drivers\etc\hosts", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.DoNothing)
+        Microsoft.VisualBasic.FileIO.FileSystem.CopyFile(systeme32 & "\drivers\etc\hosts_oldt411", systeme32 & "\drivers\etc\hosts", Microsoft.VisualBasic.FileIO.UIOption.AllDialogs, Microsoft.VisualBasic.FileIO.UICancelOption.ThrowException)
         My.Computer.FileSystem.DeleteFile(systeme32 & "\drivers\etc\hosts_oldt411")
         insertline = insertline & "Réussie: " & systeme32 & "\drivers\etc\hosts_oldt411 renommé en " & Chr(34) & "hosts" & Chr(34) & vbCrLf
         insertline = insertline & "Réussie: suppression de " & systeme32 & "\drivers\etc\hosts_oldt411" & vbCrLf
@@ -169,7 +170,7 @@ Public Class Form1
     End Sub
     Private Sub domaine_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
 
-        If dl = True Then
+        If dl = True AndAlso e.Error Is Nothing Then
             Try
                 If System.IO.File.Exists(My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-domaine.txt") Then
 
@@ -189,7 +190,7 @@ Public Class Form1
 
     End Sub
     Private Sub client_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
-        If dl = True Then
+        If dl = True AndAlso e.Error Is Nothing Then
             Try
                 If System.IO.File.Exists(My.Computer.FileSystem.SpecialDirectories.Temp & "\t411-hosts.txt") Then
 
