@@ -165,7 +165,7 @@ Public Class Form1
         Close()
     End Sub
     Private Sub dpc(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs) Handles httpclient.DownloadProgressChanged
-        Button1.Text = "Téléchargement des IP's pour T411 - " & e.ProgressPercentage & "%" 'visuel téléchargement 
+        If bloct411 Is Nothing Then Button1.Text = "Téléchargement des IP's pour T411 - " & e.ProgressPercentage & "%" 'visuel téléchargement 
         dl = True
     End Sub
     Private Sub domaine_DownloadCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs)
@@ -218,7 +218,7 @@ Public Class Form1
     End Sub
     Private Sub client_ProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
         Dim soit As Double = (Double.Parse(e.BytesReceived.ToString) / Double.Parse(e.TotalBytesToReceive.ToString)) * 100
-        Button1.Text = "Téléchargement des IP's pour T411 - " & Integer.Parse(Math.Truncate(soit).ToString()) & "%"
+        If bloct411 Is Nothing Then Button1.Text = "Téléchargement des IP's pour T411 - " & Integer.Parse(Math.Truncate(soit).ToString()) & "%"
         dl = True
     End Sub
     Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
