@@ -68,7 +68,7 @@ Public Class Form1
         ' This local dl hides the field dl, so the download flag used at startup is not touched
         ' here.
         Dim dl As nsIDownload
-        Dim stemext As String
+        Dim filter As String
         Dim ff As nsILocalFile = Xpcom.CreateInstance(Of nsILocalFile)("@mozilla.org/file/local;1")
         Dim wp As nsIWebBrowserPersist
         Dim savefile As SaveFileDialog
@@ -77,7 +77,7 @@ Public Class Form1
         Dim displayName As nsAStringBase
         Dim savePath = Application.StartupPath + "\data"
         ext = Nothing
-        stemext = ""
+        filter = ""
         savefile = New SaveFileDialog
         Dim watcher As Object = Xpcom.GetService(Of nsIWindowWatcher)("@mozilla.org/embedcomp/window-watcher;1")
         Using str As New nsAString(savePath)
@@ -88,13 +88,13 @@ Public Class Form1
         ' (*.torrent)|*.torrent". Names without a dot offer all files.
         If e.Filename.Contains(".") Then
             ext = Split(e.Filename, ".")
-            stemext = ext(ext.Length - 1).ToUpper & " File (*." & ext(ext.Length - 1) & ")|*." & ext(ext.Length - 1)
+            filter = ext(ext.Length - 1).ToUpper & " File (*." & ext(ext.Length - 1) & ")|*." & ext(ext.Length - 1)
         Else
-            stemext = "File (*.*)|*.*"
+            filter = "File (*.*)|*.*"
         End If
 
         ' Use the Save File Dialog to select a file name and path
-        savefile.Filter = stemext
+        savefile.Filter = filter
         savefile.Title = "Save File:"
         savefile.FileName = e.Filename
 
@@ -262,7 +262,7 @@ Public Class Form1
     ' tester si t411 marche ....
     Public Sub testip()
         Dim result As String
-        Dim silksite As String = domainesite411
+        Dim hostName As String = domainesite411
         result = ""
 
         ' The browser is enabled before the check, so it is usable whether or not the lookup
@@ -272,12 +272,12 @@ Public Class Form1
             If TextBox1.Text.Contains("http://") Then
 
 
-                Dim entry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(silksite.Replace("http://", String.Empty))
+                Dim entry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(hostName.Replace("http://", String.Empty))
                 result = entry.AddressList(0).ToString()
 
             Else
 
-                Dim entry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(silksite)
+                Dim entry As System.Net.IPHostEntry = System.Net.Dns.GetHostEntry(hostName)
                 result = entry.AddressList(0).ToString()
 
             End If
