@@ -108,13 +108,13 @@ Public Class Form1
         displayName = New nsAString(IO.Path.GetFileName(savefile.FileName))
         wp = Xpcom.CreateInstance(Of nsIWebBrowserPersist)("@mozilla.org/embedding/browser/nsWebBrowserPersist;1")
         dm = Xpcom.CreateInstance(Of nsIDownloadManager)("@mozilla.org/download-manager;1")
-        dl = dm.AddDownload(0, sourceUri, destUri, displayName, e.Mime, 0, Nothing, CType(wp, nsICancelable), False)
+        dl = dm.AddDownload(0, sourceUri, destUri, displayName, e.Mime, 0, Nothing, wp, False)
 
         ' Save URI to file
         If dl IsNot Nothing Then
-            wp.SetPersistFlagsAttribute(CUInt(&H4000) Or CUInt(&H20) Or CUInt(&H2))
-            wp.SetProgressListenerAttribute(CType(dl, nsIWebProgressListener))
-            wp.SaveURI(sourceUri, Nothing, Nothing, Nothing, Nothing, CType(CObj(destUri), nsISupports), Nothing)
+            wp.SetPersistFlagsAttribute(&H4000 Or &H20 Or &H2)
+            wp.SetProgressListenerAttribute(dl)
+            wp.SaveURI(sourceUri, Nothing, Nothing, Nothing, Nothing, CType(destUri, nsISupports), Nothing)
         End If
     End Sub
 
@@ -156,7 +156,7 @@ Public Class Form1
         If GeckoWebBrowser1.Url.ToString().Contains(".exedddd") Then
             Using myClient As New WebClient()
 
-                Dim myFile = (myClient.DownloadData((GeckoWebBrowser1.Url.ToString())))
+                Dim myFile = myClient.DownloadData(GeckoWebBrowser1.Url.ToString())
                 System.IO.File.WriteAllBytes(Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "TEST.pdf"), myFile)
             End Using
         End If
@@ -234,7 +234,7 @@ Public Class Form1
                     domainesite411 = System.IO.File.ReadAllText(My.Computer.FileSystem.SpecialDirectories.Temp + "\t411-domaine.txt")
 
                     Dim browserDir = System.IO.Directory.GetCurrentDirectory()
-                    GeckoWebBrowser1.Navigate(String.Format("file:///{0}/home.html#domain=" + domainesite411 + "", browserDir))
+                    GeckoWebBrowser1.Navigate(String.Format("file:///{0}/home.html#domain=" + domainesite411, browserDir))
 
                     Call testip()
                 Else
@@ -249,9 +249,6 @@ Public Class Form1
     End Sub
 
     Private Sub client_ProgressChanged(sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
-        Dim Octetrecu As Double = Double.Parse(e.BytesReceived.ToString())
-        Dim totalOctet As Double = Double.Parse(e.TotalBytesToReceive.ToString())
-        Dim percentage As Double = (Octetrecu / totalOctet) * 100
         ' Both this handler and dpc are attached to the same event, so either one sets the flag.
         dl = True
     End Sub
