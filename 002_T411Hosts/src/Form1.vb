@@ -125,7 +125,7 @@ Public Class Form1
             RichTextBox1.Text = insertline
             Button1.Enabled = False
             Label1.Visible = True
-            Label1.Text = "Modification réussie. " & vbCrLf & "Vous pouvez fermer ce programme et redémarrer votre navigateur." & vbCrLf & "Rappel: le site t411 se trouve à l'adresse www." & domainesite411 & ""
+            Label1.Text = "Modification réussie. " & vbCrLf & "Vous pouvez fermer ce programme et redémarrer votre navigateur." & vbCrLf & "Rappel: le site t411 se trouve à l'adresse www." & domainesite411
             lectureFichierHostOld(systeme32 & "\drivers\etc\hosts_oldt411")
 
             'optimisation pour zapper a la ligne jusqu'a la fin du texte
@@ -217,8 +217,8 @@ Public Class Form1
         End If
     End Sub
     Private Sub client_ProgressChanged(ByVal sender As Object, ByVal e As System.Net.DownloadProgressChangedEventArgs)
-        Dim soit As Double = (Double.Parse(e.BytesReceived.ToString) / Double.Parse(e.TotalBytesToReceive.ToString)) * 100
-        If bloct411 Is Nothing Then Button1.Text = "Téléchargement des IP's pour T411 - " & Integer.Parse(Math.Truncate(soit).ToString()) & "%"
+        Dim pourcentage As Double = e.BytesReceived / e.TotalBytesToReceive * 100
+        If bloct411 Is Nothing Then Button1.Text = "Téléchargement des IP's pour T411 - " & CInt(Math.Truncate(pourcentage)) & "%"
         dl = True
     End Sub
     Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
